@@ -9,6 +9,11 @@ Imports System.Windows.Forms
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
+    'コントロールの配置設定
+    Private Sub SetCtrlProperty()
+
+    End Sub
+
     ' ゲーム初期設定
     Private Sub ControlSetting()
 

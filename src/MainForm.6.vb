@@ -63,6 +63,13 @@ Partial Public Class MainForm
         End With
     End Sub
 
+    '問題の設定
+    Private Function InputWndSetting() As Boolean
+
+        Return False
+
+    End Function
+
     ''' <summary>
     ''' Tries up to three questions in a row. A True from InputWndSetting counts as a failed
     ''' question, and a success resets the count to 0 so the next call gets three fresh tries.

@@ -18,6 +18,11 @@ Partial Public Class MainForm
     '==================================================================
     '==================================================================
 
+    'プレイでの選択文章の配置設定
+    Private Sub DrawSelectStr()
+
+    End Sub
+
     'プレイでの選択文章描画処理
     Private Sub DrawSelectStrRect()
         Dim gr As Graphics
