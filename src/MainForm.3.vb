@@ -886,6 +886,8 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
+        'Load で閉じられたフォームには Shown を処理しない（Mono は Close 後も Shown を起こす）
+        If IsDisposed Then Exit Sub
         ' With PRFlag set, the PR picture is shown first and MeStartingFlag is left False here.
         ' Otherwise the title opens directly and saving on exit is enabled.
         If GameSetting.PRFlag = True Then
