@@ -225,7 +225,7 @@ Public Class GameSetting
     '0:不正解
     '1:正解
     '2:フルコン
-    Public Shared QuakeEffect() As Boolean
+    Public Shared QuakeEffect(2) As Boolean
     '咳き込みの頻度
     '0:咳き込みなし
     Public Shared QuakeBlink As Short

@@ -11,7 +11,68 @@ Partial Public Class MainForm
 
     'コントロールの配置設定
     Private Sub SetCtrlProperty()
+        ' The layout is made for 640x480 and scaled like the fonts in MainForm_Load: 1 at height
+        ' 480, 1.3 at 600 and 1.6 otherwise. Positions follow Resol_Size.
+        Dim r As Double
+        If GameSetting.Resol_Size.Height = 480 Then
+            r = 1
+        ElseIf GameSetting.Resol_Size.Height = 600 Then
+            r = 1.3
+        Else
+            r = 1.6
+        End If
+        Dim W As Integer = GameSetting.Resol_Size.Width
+        Dim H As Integer = GameSetting.Resol_Size.Height
+        Dim m As Integer = CInt(10 * r)
 
+        'メッセージウィンドウ（画面下）
+        GameSetting.MsgWnd_Size = New Size(W - m * 2, CInt(100 * r))
+        GameSetting.MsgWnd_Point = New Point(m, H - m - GameSetting.MsgWnd_Size.Height)
+        '表示画像（メッセージウィンドウの左上の角の上）
+        GameSetting.FacePic_Size = New Size(CInt(100 * r), CInt(100 * r))
+        GameSetting.FacePic_Point = New Point(m, GameSetting.MsgWnd_Point.Y - GameSetting.FacePic_Size.Height)
+        '入力ウィンドウ（メッセージウィンドウの上、表示画像の右から中央に）
+        Dim IW_Left As Integer = GameSetting.FacePic_Point.X + GameSetting.FacePic_Size.Width + m
+        GameSetting.InputWnd_Size = New Size(W - IW_Left * 2, CInt(80 * r))
+        GameSetting.InputWnd_Point = New Point(IW_Left, GameSetting.MsgWnd_Point.Y - m - GameSetting.InputWnd_Size.Height)
+        '制限時間バー（入力ウィンドウ内の下端）
+        LimitBarPic_Size = New Size(GameSetting.InputWnd_Size.Width - m * 2, CInt(6 * r))
+        LimitBarPic_Point = New Point(m, GameSetting.InputWnd_Size.Height - LimitBarPic_Size.Height - CInt(4 * r))
+        LimitBar_Width = LimitBarPic_Size.Width
+        'スタッフロール
+        GameSetting.Staffroll_Size = New Size(W * 3 \ 4, H * 3 \ 4)
+        GameSetting.Staffroll_Point = New Point(W \ 8, H \ 8)
+
+        '立ち絵（0:中央, 1:左, 2:右）、大きさはstand_pic_sizeで読み込まれる
+        Dim sw As Integer = GameSetting.StandPic_Size.Width
+        Dim sy As Integer = H - GameSetting.StandPic_Size.Height
+        ReDim GameSetting.StandPic_Point(2)
+        GameSetting.StandPic_Point(0) = New Point((W - sw) \ 2, sy)
+        GameSetting.StandPic_Point(1) = New Point(W \ 4 - sw \ 2, sy)
+        GameSetting.StandPic_Point(2) = New Point(W * 3 \ 4 - sw \ 2, sy)
+
+        'ライフゲージ（0:プレイヤー左上, 1:相手右上）
+        GameSetting.LifeGauge_Size = New Size(CInt(200 * r), CInt(16 * r))
+        ReDim GameSetting.LifeGauge_Point(1)
+        GameSetting.LifeGauge_Point(0) = New Point(m, m)
+        GameSetting.LifeGauge_Point(1) = New Point(W - m - GameSetting.LifeGauge_Size.Width, m)
+        'ライフ数（左上に横一列）
+        GameSetting.P_Life_Size = New Size(CInt(24 * r), CInt(24 * r))
+        ReDim GameSetting.P_Life_Point(Math.Max(GameSetting.P_LifeMax, 1) - 1)
+        For i As Integer = 0 To GameSetting.P_Life_Point.Length - 1
+            GameSetting.P_Life_Point(i) = New Point(m + i * (GameSetting.P_Life_Size.Width + CInt(4 * r)), m)
+        Next
+
+        'サムネイル（1ページ9個の3×3、ページ番号の上に中央寄せ）
+        GameSetting.Thumbnail_Size = New Size(W \ 4, H \ 4)
+        Dim gx As Integer = W \ 32
+        Dim gy As Integer = H \ 30
+        Dim tx As Integer = (W - GameSetting.Thumbnail_Size.Width * 3 - gx * 2) \ 2
+        Dim ty As Integer = (H * 9 \ 10 - GameSetting.Thumbnail_Size.Height * 3 - gy * 2) \ 2
+        For i As Integer = 0 To ThumbnailCount - 1
+            GameSetting.Thumbnail_Point(i) = New Point(tx + (i Mod 3) * (GameSetting.Thumbnail_Size.Width + gx), _
+                                                       ty + ((i Mod 9) \ 3) * (GameSetting.Thumbnail_Size.Height + gy))
+        Next
     End Sub
 
     ' ゲーム初期設定
@@ -703,7 +764,12 @@ Partial Public Class MainForm
     Private Sub FreeLicenseLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles FreeLicenseLinkLabel.LinkClicked
         ' Opens the stored link target through the shell, which normally means the default
         ' browser.
-        System.Diagnostics.Process.Start(FreeLicenseLinkLabel.Links(0).LinkData.ToString())
+        Try
+            System.Diagnostics.Process.Start(FreeLicenseLinkLabel.Links(0).LinkData.ToString())
+        Catch ex As System.ComponentModel.Win32Exception
+            'シェルで URL を開けない環境（Mono）では、URL を開くもの（xdg-open）に直接渡す
+            System.Diagnostics.Process.Start("xdg-open", FreeLicenseLinkLabel.Links(0).LinkData.ToString())
+        End Try
     End Sub
 
     Private Sub SelectFormShown()
