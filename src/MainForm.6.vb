@@ -65,9 +65,48 @@ Partial Public Class MainForm
 
     '問題の設定
     Private Function InputWndSetting() As Boolean
+        '出題出来ない問題（入力文字なし・枠に収まらない）ならTrueを返し、何も設定しない
+        Dim i As Integer = RndInt(QuestionNo)
+        Dim TempRoman As String
+        Dim KanaSize As Size, QuestionSize As Size, RomanSize As Size
 
+        'タイプライタモードはローマ字、かな入力モードは読み仮名そのものを入力する
+        If GameSetting.InputOpt = 1 Then
+            TempRoman = Kana(i)
+        Else
+            TempRoman = Roman(i)
+        End If
+        If TempRoman = "" Then Return True
+
+        With TempInputWndPic
+            Dim TempBitmap As New Bitmap(.Width, .Height)
+            Dim TempGra As Graphics = Graphics.FromImage(TempBitmap)
+            Dim DrawWidth As Integer = .Width - GameSetting.IPW_Margin * 2
+            If GameSetting.Kana_Enabled = True Then
+                KanaSize = TextRenderer.MeasureText(TempGra, Kana(i), IPW_KanaFont, Nothing, TextFormatFlags.NoPrefix)
+            End If
+            QuestionSize = TextRenderer.MeasureText(TempGra, Question(i), IPW_Font, Nothing, TextFormatFlags.NoPrefix)
+            RomanSize = TextRenderer.MeasureText(TempGra, TempRoman, IPW_Font, Nothing, TextFormatFlags.NoPrefix)
+            TempGra.Dispose()
+            TempBitmap.Dispose()
+            If KanaSize.Width > DrawWidth Or QuestionSize.Width > DrawWidth Or RomanSize.Width > DrawWidth Then Return True
+
+            KanaStr = Kana(i)
+            QuestionStr = Question(i)
+            RomanStr = TempRoman
+            RomanStr_Size = RomanSize
+
+            '制限時間バーを満タンに戻す
+            LimitBar_Width = LimitBarPic_Size.Width
+            LimitBarPic.Width = CInt(LimitBar_Width * GameSetting.DrawRatio)
+
+            '読み仮名・問題文・ローマ字を上から順に、バーより上に中央揃えで並べる
+            Dim y As Integer = CInt(GameSetting.IPW_Margin + (LimitBarPic_Point.Y - GameSetting.IPW_Margin - KanaSize.Height - QuestionSize.Height - RomanSize.Height) / 2)
+            KanaStr_Point = New Point(CInt((.Width - KanaSize.Width) / 2), y)
+            QuestionStr_Point = New Point(CInt((.Width - QuestionSize.Width) / 2), y + KanaSize.Height)
+            RomanStr_Point = New Point(CInt((.Width - RomanSize.Width) / 2), y + KanaSize.Height + QuestionSize.Height)
+        End With
         Return False
-
     End Function
 
     ''' <summary>

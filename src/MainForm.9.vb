@@ -20,7 +20,28 @@ Partial Public Class MainForm
 
     'プレイでの選択文章の配置設定
     Private Sub DrawSelectStr()
+        Dim Count As Integer = SelectStr.GetLength(0)
+        ReDim SelectStrPoint(Count - 1)
+        ReDim SelectStrSize(Count - 1)
 
+        '余白の内側に一行ずつ並べる（TempMsgWndPic上の座標）
+        For i As Integer = 0 To Count - 1
+            SelectStrSize(i) = TextRenderer.MeasureText(SelectStr(i, 0), MW_Font, Nothing, TextFormatFlags.NoPrefix)
+            SelectStrPoint(i) = New Point(GameSetting.MW_Margin, GameSetting.MW_Margin + MW_Font.Height * i)
+        Next
+
+        'おまけ再生では既読の最初の選択肢から（なければ-1）
+        ChoiceSelectNo = 0
+        If ExtraPlayFlag = True Then
+            ChoiceSelectNo = -1
+            For i As Integer = Count - 1 To 0 Step -1
+                If CBool(SelectStr(i, 2)) = True Then ChoiceSelectNo = CShort(i)
+            Next
+        End If
+
+        SelectBlink = True
+        SelectFlag = True
+        DrawSelectStrRect()
     End Sub
 
     'プレイでの選択文章描画処理

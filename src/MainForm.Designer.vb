@@ -268,7 +268,7 @@ Partial Class MainForm
         Me.FreeLicenseLinkLabel.Name = "FreeLicenseLinkLabel"
         Me.FreeLicenseLinkLabel.Size = New System.Drawing.Size(167, 12)
         Me.FreeLicenseLinkLabel.TabIndex = 0
-        Me.FreeLicenseLinkLabel.TabStop = True
+        Me.FreeLicenseLinkLabel.TabStop = False
         Me.FreeLicenseLinkLabel.Text = "Powered by ツクって たいぴんぐっ!!"
         Me.FreeLicenseLinkLabel.Visible = False
         '
