@@ -37,6 +37,12 @@ Public Module GameHost
 
     Public Sub EndGame()
         For Each o As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            ' 閉じた後にメッセージの描画タイマーが動かないよう止めておく
+            If TypeOf o Is MainForm Then
+                For Each md As String In {"md_MsgWnd", "md_InfoWnd"}
+                    If GetField(o, md) IsNot Nothing Then GetField(o, md).DrawMsgTimer.Enabled = False
+                Next
+            End If
             o.Dispose()
         Next
         MyForms.GetType().GetProperty("MainForm").SetValue(MyForms, Nothing, Nothing)

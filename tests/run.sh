@@ -14,8 +14,10 @@ if [ -z "${DISPLAY:-}" ]; then
     sleep 1
 fi
 export MONO_IOMAP=all PATH="$PWD/stubs:$PATH"
+# 利用者ごとのフォルダと一時フォルダ（Brironex_Temp）はこの実行だけのものにする
 XDG_DATA_HOME=$(mktemp -d)
-export XDG_DATA_HOME
+TMPDIR=$(mktemp -d)
+export XDG_DATA_HOME TMPDIR
 mono sample/bin/Debug/net48/MakeData.exe "$OUT"
 cd "$OUT"
 rc=0
