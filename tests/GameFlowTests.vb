@@ -67,6 +67,24 @@ Public Class GameFlowTests
         GameHost.EndGame()
     End Sub
 
+    ' J9：続けて遊ぶモード（play_mode 1）では、エンディングのあと次に登場するキャラクターのゲームが始まる
+    <Fact>
+    Public Sub ContinuationModeStartsNextCharacter()
+        Dim f As MainForm = ToTitle()
+        GameSetting.PlayMode = 1
+        GameHost.Key(f, Keys.Down)
+        GameHost.Key(f, Keys.Enter)
+        Assert.True(GameHost.PumpUntil(Function() f.ShownForm = 2))
+        Assert.True(PressUntil(f, Function() CBool(GameHost.GetField(f, "InputState"))))
+        f.C_LifeValue = 1
+        GameHost.Type(f, CStr(GameHost.GetField(f, "RomanStr")))
+        Assert.True(PressUntil(f, Function() f.ChoiceCharNo = 1))
+        Assert.True(f.sd.GameClearFlag(0))
+        Assert.Equal("#2_オープニング", GameHost.GetField(f, "ExeEventName"))
+        Assert.False(Ctl(f, "StaffrollTimer").Enabled)
+        GameHost.EndGame()
+    End Sub
+
     ' J9：時間切れで体力が尽きるとゲームオーバー画面、Enter でタイトルへ
     <Fact>
     Public Sub GameOverReturnsToTitle()
