@@ -173,6 +173,7 @@ Partial Public Class MainForm
 
                     Dim Add_Result As DialogResult
                     Add_Result = MessageBox.Show("タイトルに戻りますか？", "ゲーム中断", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                    Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
                     If Add_Result = Windows.Forms.DialogResult.Yes Then
                         ' Yes and No both cancel the close; Yes also returns to the title.
                         e.Cancel = True
@@ -205,6 +206,7 @@ Partial Public Class MainForm
 
                 Dim Add_Result As DialogResult
                 Add_Result = MessageBox.Show(TextStr & "に戻りますか？", "ゲーム中断", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
 
                 If Add_Result = Windows.Forms.DialogResult.Yes Then
 
@@ -262,6 +264,7 @@ Partial Public Class MainForm
 
                     Dim Add_Result As DialogResult
                     Add_Result = MessageBox.Show("タイトルに戻りますか？", "ゲーム中断", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                    Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
                     If Add_Result = Windows.Forms.DialogResult.Yes Then
                         e.Cancel = True
 
@@ -284,6 +287,8 @@ Partial Public Class MainForm
 
     Private Sub MainForm_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
 
+        'キーはフォームで処理する（フォーカスのあるリンクなどには渡さない）
+        e.Handled = True
         Dim find As Boolean = False
 
 
@@ -667,6 +672,7 @@ Partial Public Class MainForm
 
                                         Dim Add_Result As DialogResult
                                         Add_Result = MessageBox.Show("表示されている選択肢のイベントは未閲覧のため選択出来ません", "ゲーム中断", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                        Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
 
                                         If Add_Result = Windows.Forms.DialogResult.OK Then
 

@@ -756,6 +756,7 @@ Partial Public Class MainForm
             If e.Button = MouseButtons.Right Then
                 Dim OptionForm As New OptionForm(ms, us)
                 OptionForm.ShowDialog()
+                Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             End If
         End If
 

@@ -407,6 +407,7 @@ Partial Public Class MainForm
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim opFrm As OptionForm = New OptionForm(ms, us)
             opFrm.ShowDialog()
+            Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
 
             Exit Sub
         End If

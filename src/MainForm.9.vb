@@ -399,6 +399,7 @@ Partial Public Class MainForm
             Case MouseButtons.Right
                 sf = New OptionForm(ms, us)
                 sf.ShowDialog()
+                Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             Case MouseButtons.Left
 
                 If EventShowFlag = True Then
@@ -448,6 +449,7 @@ Partial Public Class MainForm
         If e.Button = MouseButtons.Right Then
             sf = New OptionForm(ms, us)
             sf.ShowDialog()
+            Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
         End If
     End Sub
 
@@ -529,6 +531,7 @@ Partial Public Class MainForm
             Case Windows.Forms.MouseButtons.Right
                 sf = New OptionForm(ms, us)
                 sf.ShowDialog()
+                Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             Case Windows.Forms.MouseButtons.Left
                 GameOverPic.Visible = False
                 TittleFormShown()
@@ -845,6 +848,7 @@ Partial Public Class MainForm
             If e.Button = MouseButtons.Right Then
                 sf = New OptionForm(ms, us)
                 sf.ShowDialog()
+                Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             End If
         End If
     End Sub

@@ -268,7 +268,7 @@ Partial Class MainForm
         Me.FreeLicenseLinkLabel.Name = "FreeLicenseLinkLabel"
         Me.FreeLicenseLinkLabel.Size = New System.Drawing.Size(167, 12)
         Me.FreeLicenseLinkLabel.TabIndex = 0
-        Me.FreeLicenseLinkLabel.TabStop = False
+        Me.FreeLicenseLinkLabel.TabStop = True
         Me.FreeLicenseLinkLabel.Text = "Powered by ツクって たいぴんぐっ!!"
         Me.FreeLicenseLinkLabel.Visible = False
         '
@@ -984,6 +984,7 @@ Partial Class MainForm
         Me.Controls.Add(Me.QuakeBgPic)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.Name = "MainForm"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
