@@ -1,17 +1,6 @@
 ' サンプルゲーム（sample/game）を実際の MainForm で流す：起動・エンディング・ゲームオーバー・進行の保存・Escape
 Public Class GameFlowTests
 
-    Private Shared Function Ctl(ByVal f As MainForm, ByVal Name As String) As Object
-        Return GameHost.CallPrivate(f, "get_" & Name)
-    End Function
-
-    ' PR 画像が消えてタイトルが出るまで
-    Private Shared Function ToTitle(Optional ByVal Fresh As Boolean = True) As MainForm
-        Dim f As MainForm = GameHost.StartGame(Fresh)
-        Assert.True(GameHost.PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
-        Return f
-    End Function
-
     ' タイトルの「スタート」（↓, Enter）でキャラクター選択へ
     Private Shared Sub ToSelect(ByVal f As MainForm)
         GameHost.Key(f, Keys.Down)

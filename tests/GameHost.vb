@@ -35,6 +35,18 @@ Public Module GameHost
         Return f
     End Function
 
+    ' 起動して（PR 画像のあと）タイトルが出るまで
+    Public Function ToTitle(Optional ByVal Fresh As Boolean = True) As MainForm
+        Dim f As MainForm = StartGame(Fresh)
+        Assert.True(PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
+        Return f
+    End Function
+
+    ' フォーム上のコントロール（WithEvents のプロパティ）
+    Public Function Ctl(ByVal f As MainForm, ByVal Name As String) As Object
+        Return CallPrivate(f, "get_" & Name)
+    End Function
+
     Public Sub EndGame()
         For Each o As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             ' 閉じた後にメッセージの描画タイマーが動かないよう止めておく

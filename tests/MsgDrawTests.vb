@@ -1,11 +1,5 @@
 Public Class MsgDrawTests
 
-    Private Shared Function ToTitle() As MainForm
-        Dim f As MainForm = GameHost.StartGame()
-        Assert.True(GameHost.PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
-        Return f
-    End Function
-
     Private Shared Function Png(ByVal f As Form, ByVal Name As String) As Byte()
         Using ms As New MemoryStream()
             DirectCast(f.Controls.Find(Name, True)(0), PictureBox).Image.Save(ms, Imaging.ImageFormat.Png)

@@ -1,16 +1,6 @@
 ' 画面：PR 画像・タイトル・アルバムと、それを支える画像読み込み・解放条件・ページ分け・配置
 Public Class ScreenTests
 
-    Private Shared Function Ctl(ByVal f As MainForm, ByVal Name As String) As Object
-        Return GameHost.CallPrivate(f, "get_" & Name)
-    End Function
-
-    Private Shared Function ToTitle(Optional ByVal Fresh As Boolean = True) As MainForm
-        Dim f As MainForm = GameHost.StartGame(Fresh)
-        Assert.True(GameHost.PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
-        Return f
-    End Function
-
     Private Shared Sub Press(ByVal f As MainForm, ByVal ParamArray k() As Keys)
         For Each One As Keys In k
             GameHost.Key(f, One)
@@ -97,7 +87,6 @@ Public Class ScreenTests
         Assert.True(GameHost.PumpUntil(Function() f.ShownForm = 2))
         Assert.True(Ctl(f, "MainPic").Visible)
         Assert.Equal("#1_オープニング", GameHost.GetField(f, "ExeEventName"))
-        Assert.True(GameHost.PumpUntil(Function() Not GameHost.GetField(f, "md_MsgWnd").MW_Drawing))
         GameHost.EndGame()
     End Sub
 

@@ -24,16 +24,10 @@ Public Class SoundTests
         File.Delete(LogPath)
     End Function
 
-    Private Function TitleShown() As MainForm
-        Dim f As MainForm = GameHost.StartGame()
-        Assert.True(GameHost.PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
-        Return f
-    End Function
-
     ' J13：体験版の「Powered by」リンクを押すと、その URL が URL を開くもの（xdg-open）に渡る
     <Fact>
     Public Sub TrialLinkHandsAddressToOpener()
-        Dim f As MainForm = TitleShown()
+        Dim f As MainForm = ToTitle()
         Try
             Dim Link As LinkLabel = GameHost.GetField(f, "_FreeLicenseLinkLabel")
             Assert.True(Link.Visible)
@@ -48,7 +42,7 @@ Public Class SoundTests
     ' J5：タイトルの右クリックで開くオプションで BGM の音量を変えると、鳴っている BGM に届き、終了時に保存され次の起動で読まれる
     <Fact>
     Public Sub VolumeFromOptionsReachesMusicAndIsSaved()
-        Dim f As MainForm = TitleShown()
+        Dim f As MainForm = ToTitle()
         Try
             Dim t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
@@ -75,7 +69,7 @@ Public Class SoundTests
     ' MciSound の決まり：「Nothing」とボイスなしのゲームのボイスは何も鳴らさない。BGM_Play は鳴っている曲を止めてから鳴らす
     <Fact>
     Public Sub NothingPlaysNothingAndBgmReplacesMusic()
-        Dim f As MainForm = TitleShown()
+        Dim f As MainForm = ToTitle()
         Dim VoiceOpt As Boolean = GameSetting.VoiceOpt
         Try
             Dim Log As String = StdErrOf(Sub()
@@ -99,7 +93,7 @@ Public Class SoundTests
     ' SE の終わりを待つタイマー：タイトルの Start で鳴る SE が終わると、待っていた処理（ゲーム開始）が進む
     <Fact>
     Public Sub SeWaitEnds()
-        Dim f As MainForm = TitleShown()
+        Dim f As MainForm = ToTitle()
         Try
             Dim Log As String = StdErrOf(Sub() GameHost.CallPrivate(f, "StartBtn_Enter"))
             Assert.Contains("play SE", Log)

@@ -22,8 +22,7 @@ Public Class TypingTests
 
     ' タイトルから1人目を選び、オープニングの選択肢を SelectKeys で選んで最初の問題まで
     Private Shared Function ToQuestion(ByVal ParamArray SelectKeys() As Keys) As MainForm
-        Dim f As MainForm = GameHost.StartGame()
-        Assert.True(GameHost.PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
+        Dim f As MainForm = ToTitle()
         GameHost.Key(f, Keys.Down)
         GameHost.Key(f, Keys.Enter)
         Assert.True(GameHost.PumpUntil(Function() f.ShownForm = 1))
@@ -39,12 +38,6 @@ Public Class TypingTests
         Dim l As Integer = Array.IndexOf(DirectCast(Field(f, "AdminLabelName"), String()())(e), Label)
         Return DirectCast(Field(f, "AdminLabelFlag"), Boolean()())(e)(l)
     End Function
-
-    ' 文字送りのタイマーはフォームと別に動くので、描き終えてから閉じる
-    Private Shared Sub EndGame(ByVal f As MainForm)
-        GameHost.PumpUntil(Function() Not DirectCast(Field(f, "md_MsgWnd"), MsgDraw).MW_Drawing)
-        GameHost.EndGame()
-    End Sub
 
     ' J7：ミスは時間を減らし、打ち終えれば相手に、時間切れなら自分に文字数分のダメージ
     <Fact>
@@ -67,7 +60,7 @@ Public Class TypingTests
         Dim P_Life As Integer = f.P_LifeValue
         GameHost.SetField(f, "InputRemainingTime", 1)
         Assert.True(GameHost.PumpUntil(Function() f.P_LifeValue = P_Life - Guide.Length))
-        EndGame(f)
+        GameHost.EndGame()
     End Sub
 
     ' J8：選択肢をキーで選ぶとそのラベルへ進み、勝利2では見たラベル（いいえ）の条件でルートBが選ばれる
@@ -83,7 +76,7 @@ Public Class TypingTests
         Assert.True(EnterUntil(f, Function() Seen(f, "#1_勝利2", "ルートB")))
         Assert.False(Seen(f, "#1_勝利2", "ルートA"))
         Assert.False(Seen(f, "#1_勝利2", "メイン"))
-        EndGame(f)
+        GameHost.EndGame()
     End Sub
 
     ' かなをローマ字にする（綴りの設定 0 / 1 / 2 は OptionForm の選択肢の順）
@@ -123,8 +116,7 @@ Public Class TypingTests
     ' 空のガイドや枠より広い文は出題せず（何も変えない）、出せる問題は枠の中に配置する
     <Fact>
     Public Sub InputWndSettingRefusesWhatCannotBePlayed()
-        Dim f As MainForm = GameHost.StartGame()
-        Assert.True(GameHost.PumpUntil(Function() f.MeStartingFlag AndAlso f.ShownForm = 0))
+        Dim f As MainForm = ToTitle()
         GameHost.SetField(f, "Kana", New String() {"ー", New String("あ"c, 200), "ねこ"})
         GameHost.SetField(f, "Question", New String() {"", "長い", "猫"})
         GameHost.SetField(f, "Roman", New String() {"", "aaaa", "neko"})
