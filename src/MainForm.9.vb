@@ -24,10 +24,12 @@ Partial Public Class MainForm
         ReDim SelectStrPoint(Count - 1)
         ReDim SelectStrSize(Count - 1)
 
-        '余白の内側に一行ずつ並べる（TempMsgWndPic上の座標）
+        '余白の内側に一行ずつ、前の選択肢の測った高さの分だけ下へ並べる（TempMsgWndPic上の座標）
+        Dim Top As Integer = GameSetting.MW_Margin
         For i As Integer = 0 To Count - 1
             SelectStrSize(i) = TextRenderer.MeasureText(SelectStr(i, 0), MW_Font, Nothing, TextFormatFlags.NoPrefix)
-            SelectStrPoint(i) = New Point(GameSetting.MW_Margin, GameSetting.MW_Margin + MW_Font.Height * i)
+            SelectStrPoint(i) = New Point(GameSetting.MW_Margin, Top)
+            Top += SelectStrSize(i).Height
         Next
 
         'おまけ再生では既読の最初の選択肢から（なければ-1）

@@ -20,14 +20,19 @@ Public Class TypingTests
                                   End Function, 30000)
     End Function
 
-    ' タイトルから1人目を選び、オープニングの選択肢を SelectKeys で選んで最初の問題まで
-    Private Shared Function ToQuestion(ByVal ParamArray SelectKeys() As Keys) As MainForm
+    ' タイトルから1人目を選んでゲーム画面へ
+    Private Shared Function ToOpening() As MainForm
         Dim f As MainForm = ToTitle()
         GameHost.Key(f, Keys.Down)
         GameHost.Key(f, Keys.Enter)
         Assert.True(GameHost.PumpUntil(Function() f.ShownForm = 1))
         GameHost.Key(f, Keys.Enter)
         Assert.True(GameHost.PumpUntil(Function() f.ShownForm = 2))
+        Return f
+    End Function
+
+    ' オープニングの選択肢を SelectKeys で選んで最初の問題まで
+    Private Shared Function ToQuestion(ByVal f As MainForm, ByVal ParamArray SelectKeys() As Keys) As MainForm
         Assert.True(EnterUntil(f, Function() CBool(Field(f, "InputState")), SelectKeys))
         Return f
     End Function
@@ -42,7 +47,7 @@ Public Class TypingTests
     ' J7：ミスは時間を減らし、打ち終えれば相手に、時間切れなら自分に文字数分のダメージ
     <Fact>
     Public Sub TypingHitsMissesAndTimesOut()
-        Dim f As MainForm = ToQuestion()
+        Dim f As MainForm = ToQuestion(ToOpening())
         Dim Guide As String = CStr(Field(f, "RomanStr"))
         Dim Time As Integer = CInt(Field(f, "InputRemainingTime"))
         GameHost.Type(f, If(Guide(0) = "q"c, "z", "q"))
@@ -63,10 +68,19 @@ Public Class TypingTests
         GameHost.EndGame()
     End Sub
 
-    ' J8：選択肢をキーで選ぶとそのラベルへ進み、勝利2では見たラベル（いいえ）の条件でルートBが選ばれる
+    ' J8：選択肢は互いに重ならず、キーで選ぶとそのラベルへ進み、勝利2では見たラベル（いいえ）の条件でルートBが選ばれる
     <Fact>
     Public Sub ChoiceByKeysAndRouteBySeenLabel()
-        Dim f As MainForm = ToQuestion(Keys.Down)
+        Dim f As MainForm = ToOpening()
+        Assert.True(EnterUntil(f, Function() CBool(Field(f, "SelectFlag"))))
+        Dim Points() As Point = DirectCast(Field(f, "SelectStrPoint"), Point())
+        Dim Sizes() As Size = DirectCast(Field(f, "SelectStrSize"), Size())
+        For i As Integer = 0 To Points.Length - 1
+            For j As Integer = i + 1 To Points.Length - 1
+                Assert.False(New Rectangle(Points(i), Sizes(i)).IntersectsWith(New Rectangle(Points(j), Sizes(j))))
+            Next
+        Next
+        ToQuestion(f, Keys.Down)
         Assert.True(Seen(f, "#1_オープニング", "いいえ"))
         Assert.False(Seen(f, "#1_オープニング", "はい"))
 
