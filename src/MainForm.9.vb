@@ -25,11 +25,12 @@ Partial Public Class MainForm
         ReDim SelectStrSize(Count - 1)
 
         '余白の内側に一行ずつ、前の選択肢の測った高さの分だけ下へ並べる（TempMsgWndPic上の座標）
+        'マウスの範囲は下端の行も含むので、選択肢の間を1ドットあける
         Dim Top As Integer = GameSetting.MW_Margin
         For i As Integer = 0 To Count - 1
             SelectStrSize(i) = TextRenderer.MeasureText(SelectStr(i, 0), MW_Font, Nothing, TextFormatFlags.NoPrefix)
             SelectStrPoint(i) = New Point(GameSetting.MW_Margin, Top)
-            Top += SelectStrSize(i).Height
+            Top += SelectStrSize(i).Height + 1
         Next
 
         'おまけ再生では既読の最初の選択肢から（なければ-1）

@@ -75,9 +75,10 @@ Public Class TypingTests
         Assert.True(EnterUntil(f, Function() CBool(Field(f, "SelectFlag"))))
         Dim Points() As Point = DirectCast(Field(f, "SelectStrPoint"), Point())
         Dim Sizes() As Size = DirectCast(Field(f, "SelectStrSize"), Size())
+        ' マウスの範囲は下端の行も含むので、高さを1足した矩形どうしも重ならない
         For i As Integer = 0 To Points.Length - 1
             For j As Integer = i + 1 To Points.Length - 1
-                Assert.False(New Rectangle(Points(i), Sizes(i)).IntersectsWith(New Rectangle(Points(j), Sizes(j))))
+                Assert.False(New Rectangle(Points(i), Sizes(i) + New Size(0, 1)).IntersectsWith(New Rectangle(Points(j), Sizes(j) + New Size(0, 1))))
             Next
         Next
         ToQuestion(f, Keys.Down)
