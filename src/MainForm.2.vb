@@ -230,7 +230,7 @@ Partial Public Class MainForm
                     AdminEventName(EventCount - 1) = t
                     j = 0
                     ' Labels are collected until the matching "</event name>". Scanning then
-                    ' resumes on the line after it.
+                    ' resumes on the line after it, or ends when the closing tag is missing.
                     For k = i + 1 To EventScript.Items.Count - 1
                         s = EventScript.Items(k)
                         If s <> "</event " & t & ">" Then
@@ -244,10 +244,13 @@ Partial Public Class MainForm
                                 AdminLabelFlag(EventCount - 1)(j - 1) = False
                             End If
                         Else
-                            i = k + 1
                             Exit For
                         End If
                     Next
+                    i = k + 1
+                Else
+                    ' イベントの外の行は読み飛ばす
+                    i += 1
                 End If
             Loop
             If My.Computer.FileSystem.FileExists(LocalAppFolderPath & "\Save.dat") Then

@@ -473,10 +473,11 @@ Partial Public Class MainForm
     Private Sub MakeRandomInt(ByVal MaxValue As Integer)
         Dim Random1 As System.Random, Random2 As System.Random
         Dim n1 As Integer, n2 As Integer, n3 As Integer
-        Dim Seed As Integer = Environment.TickCount + New System.Random().Next(10)
+        Dim Seed As Integer = Environment.TickCount + New System.Random().Next(1, 10)
 
         Random1 = New System.Random()
-        ' The two generators get separate seeds and pick the two positions of each swap.
+        ' Random1 may take the tick count as its seed, so the addend of at least 1 gives the two
+        ' generators separate seeds. They pick the two positions of each swap.
         Random2 = New System.Random(Seed)
 
         For i As Integer = 0 To MaxValue - 1

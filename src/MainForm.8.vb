@@ -314,8 +314,7 @@ Partial Public Class MainForm
     Private Function ScriptProcessing() As Boolean
         Dim RouteSplitPoint As Integer
         Dim OperationContent, CommandName, CommandBody, TempCommandBody As String
-        ' LinePointer advances only on lines containing ";", so every line it can reach must have
-        ' one.
+        ' Lines without ";", such as "<label name>", are stepped over.
         Do While LinePointer <= ExeEventScript.Items.Count - 1
             OperationContent = ExeEventScript.Items(LinePointer)
             RouteSplitPoint = OperationContent.IndexOf(";")
@@ -501,8 +500,8 @@ Partial Public Class MainForm
                         EventShowFlag = False
                         Return True
                 End Select
-                LinePointer += 1
             End If
+            LinePointer += 1
         Loop
     End Function
 

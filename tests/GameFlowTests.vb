@@ -37,6 +37,13 @@ Public Class GameFlowTests
         Assert.True(Ctl(f, "TittlePic").Visible)
         Assert.False(Ctl(f, "ExtraBtnPic").Visible)
         Assert.Equal({True, True, False}, GameSetting.EntryChar)
+
+        ' イベントの外の行と閉じタグのないイベントがあっても、表を作り終える
+        Dim Script As ListBox = Ctl(f, "EventScript")
+        Script.Items.Clear()
+        Script.Items.AddRange({"<event A>", "<label メイン>", "exit;", "</event A>", "メモ", "<event B>", "<label メイン>", "exit;"})
+        Assert.True(Threading.Tasks.Task.Run(Sub() GameHost.CallPrivate(f, "SetEventAdminInfo")).Wait(5000))
+        Assert.Equal({"A", "B"}, GameHost.GetField(f, "AdminEventName"))
         GameHost.EndGame()
     End Sub
 

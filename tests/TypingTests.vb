@@ -91,6 +91,14 @@ Public Class TypingTests
         Assert.True(EnterUntil(f, Function() Seen(f, "#1_勝利2", "ルートB")))
         Assert.False(Seen(f, "#1_勝利2", "ルートA"))
         Assert.False(Seen(f, "#1_勝利2", "メイン"))
+
+        ' 命令のない行（次のラベル）は飛ばして exit まで進む
+        Dim Script As ListBox = Ctl(f, "ExeEventScript")
+        Script.Items.Clear()
+        Script.Items.AddRange({"<label x>", "exit;"})
+        GameHost.SetField(f, "LinePointer", 0)
+        Dim Run As Threading.Tasks.Task(Of Object) = Threading.Tasks.Task.Run(Function() GameHost.CallPrivate(f, "ScriptProcessing"))
+        Assert.True(Run.Wait(5000) AndAlso CBool(Run.Result))
         GameHost.EndGame()
     End Sub
 
