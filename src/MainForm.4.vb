@@ -533,8 +533,8 @@ Partial Public Class MainForm
             If ExtraMode_Enabled Then
                 Tempg.DrawImage(ExtraPic.Image, ExtraBtnPic.Left, ExtraBtnPic.Top, ExtraBtnPic.Width, ExtraBtnPic.Height)
             End If
-            CompoundPic(ExitBtnPic, ExitPic.Image, .Image)
             Tempg.DrawImage(StartPic.Image, StartBtnPic.Left, StartBtnPic.Top, StartBtnPic.Width, StartBtnPic.Height)
+            CompoundPic(ExitBtnPic, ExitPic.Image, .Image)
             CompoundPic(Ro_ExitBtnPic, Ro_ExitPic.Image, .Image)
             Tempg.Dispose()
         End With
@@ -756,6 +756,7 @@ Partial Public Class MainForm
             If e.Button = MouseButtons.Right Then
                 Dim OptionForm As New OptionForm(ms, us)
                 OptionForm.ShowDialog()
+                OptionForm.Dispose()
                 Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             End If
         End If

@@ -77,6 +77,7 @@ Partial Public Class MainForm
             ' button, so the reversed button is composed over its real neighbours without its own
             ' normal image showing underneath.
             For No = 0 To (GameSetting.EntryCount - 1)
+                TempG.Dispose()
                 .Refresh()
                 .Image = New Bitmap(.Width, .Height)
                 TempG = Graphics.FromImage(.Image)
@@ -347,6 +348,7 @@ Partial Public Class MainForm
                     TempG.DrawImage(DecidPic(ChoiceCharNo).Image, .Left, .Top, .Width, .Height)
                 End With
             End If
+            TempG.Dispose()
         End With
 
 
@@ -407,6 +409,7 @@ Partial Public Class MainForm
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim opFrm As OptionForm = New OptionForm(ms, us)
             opFrm.ShowDialog()
+            opFrm.Dispose()
             Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
 
             Exit Sub
@@ -768,7 +771,7 @@ Partial Public Class MainForm
                     If StrSize.Width < DrawClientSize.Width Then
                         DrawPoint.X = CInt(.Width / 2 - StrSize.Width / 2)
                     Else
-                        DrawPoint.X = GameSetting.MW_Margin
+                        DrawPoint.X = GameSetting.IPW_Margin
                         '文字列を描画枠内ギリギリにする
                         s = ModificationStr(TempG, IPW_Font, s, DrawClientSize.Width)
                     End If

@@ -402,6 +402,7 @@ Partial Public Class MainForm
             Case MouseButtons.Right
                 sf = New OptionForm(ms, us)
                 sf.ShowDialog()
+                sf.Dispose()
                 Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             Case MouseButtons.Left
 
@@ -452,6 +453,7 @@ Partial Public Class MainForm
         If e.Button = MouseButtons.Right Then
             sf = New OptionForm(ms, us)
             sf.ShowDialog()
+            sf.Dispose()
             Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
         End If
     End Sub
@@ -534,6 +536,7 @@ Partial Public Class MainForm
             Case Windows.Forms.MouseButtons.Right
                 sf = New OptionForm(ms, us)
                 sf.ShowDialog()
+                sf.Dispose()
                 Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             Case Windows.Forms.MouseButtons.Left
                 GameOverPic.Visible = False
@@ -851,6 +854,7 @@ Partial Public Class MainForm
             If e.Button = MouseButtons.Right Then
                 sf = New OptionForm(ms, us)
                 sf.ShowDialog()
+                sf.Dispose()
                 Me.Focus()      'ダイアログを閉じた後、キー入力をフォームに戻す
             End If
         End If
