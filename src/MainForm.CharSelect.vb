@@ -199,21 +199,21 @@ Partial Public Class MainForm
             Exit Sub
         End If
         ' Set before anything else so repeated clicks during the decision sequence are ignored; it
-        ' is cleared only in SeepTimer2_Tick.
+        ' is cleared only in GameFormShownTimer_Tick.
         BtnClickFlag = True
         ms.SE_Play(GameSetting.SelectSE)
 
         'キャラ選択時の動作を起こさせる
-        SeepTimer1.Enabled = True
+        CharDecidedTimer.Enabled = True
     End Sub
 
     '<summary>
     'キャラ選択時の動作
     '※他のボタンがある場合それを消す
     '</summary>
-    Private Sub SeepTimer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeepTimer1.Tick
+    Private Sub CharDecidedTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CharDecidedTimer.Tick
         ' Disabled first so the timer acts as a one-shot delay.
-        SeepTimer1.Enabled = False
+        CharDecidedTimer.Enabled = False
 
         CharDecided()
     End Sub
@@ -251,11 +251,11 @@ Partial Public Class MainForm
             ms.Voice_Play(GameSetting.InfoVoice(ChoiceCharNo))
             ' If playback is not running right after Voice_Play, the pause before the game screen
             ' is 3 seconds; otherwise it is 1 second counted from the end of the voice, since
-            ' SeepTimer2 starts only once the voice stops.
+            ' GameFormShownTimer starts only once the voice stops.
             If ms.VoicePlaying = False Then
-                SeepTimer2.Interval = 3000
+                GameFormShownTimer.Interval = 3000
             Else
-                SeepTimer2.Interval = 1000
+                GameFormShownTimer.Interval = 1000
             End If
             MsgVoiceWaitTimer.Enabled = True
         End If
@@ -317,12 +317,12 @@ Partial Public Class MainForm
                 ' With no voice the pause is 3 seconds at MsgSpeed 10 or below and 2 seconds above
                 ' it.
                 If us.MsgSpeed <= 10 Then
-                    SeepTimer2.Interval = 3000
+                    GameFormShownTimer.Interval = 3000
                 Else
-                    SeepTimer2.Interval = 2000
+                    GameFormShownTimer.Interval = 2000
                 End If
             Else
-                SeepTimer2.Interval = 1000
+                GameFormShownTimer.Interval = 1000
             End If
 
             '解説描画が終了したら解説ボイス再生
@@ -367,17 +367,17 @@ Partial Public Class MainForm
 #End Region
 
     Private Sub MsgVoiceWaitTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MsgVoiceWaitTimer.Tick
-        ' Polled until both the voice and the message drawing have finished; the SeepTimer2
+        ' Polled until both the voice and the message drawing have finished; the GameFormShownTimer
         ' interval was already chosen before this timer was enabled.
         If ms.VoicePlaying = False And md_InfoWnd.MW_Drawing = False Then
             MsgVoiceWaitTimer.Enabled = False
-            SeepTimer2.Enabled = True
+            GameFormShownTimer.Enabled = True
         End If
     End Sub
 
-    Private Sub SeepTimer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeepTimer2.Tick
-        ' One-shot, like SeepTimer1.
-        SeepTimer2.Enabled = False
+    Private Sub GameFormShownTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GameFormShownTimer.Tick
+        ' One-shot, like CharDecidedTimer.
+        GameFormShownTimer.Enabled = False
 
         ' Clears the click lock that blocks hovering, a second decision and the options dialog.
         BtnClickFlag = False

@@ -30,7 +30,7 @@ Partial Class MainForm
     Friend WithEvents CharDecidPic As System.Windows.Forms.PictureBox
     Friend WithEvents CharInfoPic As System.Windows.Forms.PictureBox
     Friend WithEvents TempInfoWndBgPic As System.Windows.Forms.PictureBox
-    Friend WithEvents SeepTimer1 As System.Windows.Forms.Timer
+    Friend WithEvents CharDecidedTimer As System.Windows.Forms.Timer
     Friend WithEvents StaffrollTimer As System.Windows.Forms.Timer
     Friend WithEvents CenterStandPic As System.Windows.Forms.PictureBox
     Friend WithEvents LeftStandPic As System.Windows.Forms.PictureBox

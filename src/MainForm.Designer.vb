@@ -38,7 +38,7 @@ Partial Class MainForm
         Me.CharDecidPic = New System.Windows.Forms.PictureBox
         Me.CharInfoPic = New System.Windows.Forms.PictureBox
         Me.TempInfoWndBgPic = New System.Windows.Forms.PictureBox
-        Me.SeepTimer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.CharDecidedTimer = New System.Windows.Forms.Timer(Me.components)
         Me.StaffrollTimer = New System.Windows.Forms.Timer(Me.components)
         Me.CenterStandPic = New System.Windows.Forms.PictureBox
         Me.LeftStandPic = New System.Windows.Forms.PictureBox
@@ -87,7 +87,7 @@ Partial Class MainForm
         Me.GameOverPic = New System.Windows.Forms.PictureBox
         Me.WinFacePic = New System.Windows.Forms.PictureBox
         Me.DrawNextQuestionTimer = New System.Windows.Forms.Timer(Me.components)
-        Me.SeepTimer2 = New System.Windows.Forms.Timer(Me.components)
+        Me.GameFormShownTimer = New System.Windows.Forms.Timer(Me.components)
         CType(Me.Ro_ExitBtnPic, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ExitBtnPic, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Ro_StartBtnPic, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -453,9 +453,9 @@ Partial Class MainForm
         Me.TempInfoWndBgPic.TabStop = False
         Me.TempInfoWndBgPic.Visible = False
         '
-        'SeepTimer1
+        'CharDecidedTimer
         '
-        Me.SeepTimer1.Interval = 1000
+        Me.CharDecidedTimer.Interval = 1000
         '
         'StaffrollTimer
         '
@@ -910,9 +910,9 @@ Partial Class MainForm
         '
         Me.DrawNextQuestionTimer.Interval = 500
         '
-        'SeepTimer2
+        'GameFormShownTimer
         '
-        Me.SeepTimer2.Interval = 1000
+        Me.GameFormShownTimer.Interval = 1000
         '
         'MainForm
         '

@@ -10,14 +10,14 @@ Partial Public Class MainForm
     ' <event ○○○>～</event ○○○>の文字列も含めてコピーしておく
 
     Private Function EventProcessing(ByVal Sign As String, ByVal EventName As String) As Boolean
-        Dim NextEventFlag As Boolean = True
+        Dim NotFoundFlag As Boolean = True
         ' ExeEventName includes Sign, and SetExeLabelFlag and GetExeLabelFlag match it against
         ' AdminEventName.
         ExeEventName = Sign & EventName
         Dim EventStartCount, EventEndCount As Integer
         For EventStartCount = 0 To EventScript.Items.Count - 1
             If "<event " & ExeEventName & ">" = CStr(EventScript.Items(EventStartCount)) Then
-                NextEventFlag = False
+                NotFoundFlag = False
                 ExeEventScript.Items.Clear()
                 For EventEndCount = EventStartCount + 1 To EventScript.Items.Count - 1
                     If "</event " & ExeEventName & ">" = CStr(EventScript.Items(EventEndCount)) Then
@@ -35,7 +35,7 @@ Partial Public Class MainForm
             End If
         Next
 
-        If Not NextEventFlag Then
+        If Not NotFoundFlag Then
             Dim IsJudge As Boolean
             Dim LabelName, UncheckedRouteSetting, OneRouteList, CheckLabelName, CheckJunction, CheckEventName As String
             Dim RouteSplitPoint, RoutePointer As Integer
@@ -610,12 +610,12 @@ Partial Public Class MainForm
             .Image = New Bitmap(.Width, .Height)
             Dim g As Graphics = Graphics.FromImage(.Image)
             g.DrawImage(TempMainPic.Image, 0, 0, .Width, .Height)
-            Dim ArraySort As Integer
-            For ArraySort = 0 To 2
+            Dim ZOrder As Integer
+            For ZOrder = 0 To 2
                 ' Layers are drawn from the lowest up, so higher layers cover lower ones. Each
                 ' stand box's Left, Top, Width and Height are used as coordinates inside MainPic.
-                With StandPic(StandPic_ZOrder(ArraySort))
-                    g.DrawImage(StandPic(StandPic_ZOrder(ArraySort)).Image, .Left, .Top, .Width, .Height)
+                With StandPic(StandPic_ZOrder(ZOrder))
+                    g.DrawImage(StandPic(StandPic_ZOrder(ZOrder)).Image, .Left, .Top, .Width, .Height)
                 End With
             Next
             g.Dispose()

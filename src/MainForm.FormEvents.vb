@@ -544,7 +544,7 @@ Partial Public Class MainForm
                                     ' FormClosing cancel without a prompt.
                                     BtnClickFlag = True
                                     ms.SE_Play(GameSetting.SelectSE)
-                                    SeepTimer1.Enabled = True
+                                    CharDecidedTimer.Enabled = True
 
                                 End If
 

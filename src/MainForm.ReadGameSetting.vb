@@ -158,7 +158,7 @@ Partial Public Class MainForm
         Dim Count As Integer = 0
         Dim TempStr As String
         Dim pos As Integer
-        Dim index1 As Integer
+        Dim index As Integer
 
         flag = False
         TempStr = Value
@@ -179,19 +179,19 @@ Partial Public Class MainForm
         Value = Value.Substring(1)
         Value = Value.Remove(Value.Length - 1)
 
-        For index1 = 0 To Count - 1 Step 1
+        For index = 0 To Count - 1 Step 1
             pos = Value.IndexOf(">,<")
 
             If pos > -1 Then
                 TempStr = Value.Remove(pos)
                 Value = Value.Substring(pos + 3)
                 pos = TempStr.IndexOf(",")
-                EventReq(index1, 0) = TempStr.Remove(pos)
-                EventReq(index1, 1) = TempStr.Substring(pos + 1)
+                EventReq(index, 0) = TempStr.Remove(pos)
+                EventReq(index, 1) = TempStr.Substring(pos + 1)
             Else
                 pos = Value.IndexOf(",")
-                EventReq(index1, 0) = Value.Remove(pos)
-                EventReq(index1, 1) = Value.Substring(pos + 1)
+                EventReq(index, 0) = Value.Remove(pos)
+                EventReq(index, 1) = Value.Substring(pos + 1)
             End If
         Next
     End Sub
@@ -277,19 +277,19 @@ Partial Public Class MainForm
             If "</question " & qName & ">" = CStr(QuestionList.Items(index)) Then
                 flag = True
             Else
-                Dim Key2 As String = CStr(QuestionList.Items(index))
+                Dim LineStr As String = CStr(QuestionList.Items(index))
 
-                Key2 = Key2.Substring(1)
+                LineStr = LineStr.Substring(1)
 
                 ' An entry looks like "kana","question". The leading quote is dropped, the text
                 ' splits at the three-character quote-comma-quote run, and the trailing quote is
                 ' removed, so "abc","xyz" gives abc and xyz.
-                pos = Key2.IndexOf(""",""")
-                Kana(Count) = Key2.Remove(pos)
+                pos = LineStr.IndexOf(""",""")
+                Kana(Count) = LineStr.Remove(pos)
 
-                Key2 = Key2.Substring(pos + 3)
+                LineStr = LineStr.Substring(pos + 3)
 
-                Question(Count) = Key2.Remove(Key2.Length - 1)
+                Question(Count) = LineStr.Remove(LineStr.Length - 1)
 
                 index += 1
                 Count += 1

@@ -22,7 +22,6 @@ Partial Public Class MainForm
         Dim right As String                 'タグまでの文字列
         Dim Tag As Boolean                  'タグフラグ
         Dim count As Integer
-        Dim CharCount As String
         Dim StrArray(0) As String
         'ゲームセッティングデータを読み込む
         Tag = False
@@ -32,69 +31,67 @@ Partial Public Class MainForm
         ' backslash, before this runs.
         read = New System.IO.StreamReader(TempFolderPath & "\GameSetting.dat", System.Text.Encoding.Default)
         While Not (read.EndOfStream = True)
-            ' Here right holds the whole line and CharCount the value after the first ";". In the
-            ' other readers, left is the line and right the value.
-            right = read.ReadLine()
+            left = read.ReadLine()
             If Tag = False Then
                 ' The tag must match the whole line exactly, so leading or trailing spaces hide
                 ' the section. Until it is found, every line is skipped.
-                If right = "<tittle>" Then
+                If left = "<tittle>" Then
                     Tag = True
                 End If
             Else
-                If right <> "" Then
+                If left <> "" Then
                     ' The key ends at the first ";", so a value may itself contain ";".
-                    count = right.IndexOf(";")
+                    count = left.IndexOf(";")
                     If count > -1 Then
-                        CharCount = right.Substring(count + 1)
-                        left = right.Remove(count)
+                        right = left.Substring(count + 1)
+                        left = left.Remove(count)
                         '各種オプションを代入
                         Select Case left
                             Case "version_info"         'バージョン情報
-                                GameSetting.VersionInfo = CharCount
+                                GameSetting.VersionInfo = right
                             Case "game_tittle"          'ゲームタイトルバー文字
                                 ' An empty value keeps the title already on the form.
-                                If CharCount <> "" Then
-                                    Me.Text = CharCount
+                                If right <> "" Then
+                                    Me.Text = right
                                 End If
                             Case "icon_img"             'ゲームタイトルバーアイコン
                                 ' The literal text "Nothing", not an empty value, means no icon.
-                                If CharCount <> "Nothing" Then
+                                If right <> "Nothing" Then
                                     ' Any failure is swallowed, so a missing or unreadable icon
                                     ' leaves the form's current icon in place.
                                     Try
                                         'アイコンファイルを復号化し、表示してから暗号化ファイルを削除する
-                                        Crypto.Decryption(DataFolderPath & "\Img", CharCount, CryptoKey)
+                                        Crypto.Decryption(DataFolderPath & "\Img", right, CryptoKey)
                                         ' The icon is read from the temp folder under the same
                                         ' file name, so the plain file must exist there by this
                                         ' point. It is deleted only after the Icon has been
                                         ' created from it.
-                                        Me.Icon = New System.Drawing.Icon(TempFolderPath & "\" & CharCount)
-                                        My.Computer.FileSystem.DeleteFile(TempFolderPath & "\" & CharCount)
+                                        Me.Icon = New System.Drawing.Icon(TempFolderPath & "\" & right)
+                                        My.Computer.FileSystem.DeleteFile(TempFolderPath & "\" & right)
                                     Catch ex As Exception
                                     End Try
                                 End If
                             Case "resol_size"           'ゲーム画面全体の解像度サイズ
-                                GameSetting.Resol_Size = GetSizeStructure(CharCount)
+                                GameSetting.Resol_Size = GetSizeStructure(right)
                             Case "start_btn_point"      'ゲームスタートボタンの位置
-                                GameSetting.StartBtn_Point = GetPointStructure(CharCount)
+                                GameSetting.StartBtn_Point = GetPointStructure(right)
                             Case "exit_btn_point"       'ゲームエンドボタンの位置
-                                GameSetting.ExitBtn_Point = GetPointStructure(CharCount)
+                                GameSetting.ExitBtn_Point = GetPointStructure(right)
                             Case "extra_btn_point"      'エクストラボタンの位置
-                                GameSetting.ExtraBtn_Point = GetPointStructure(CharCount)
+                                GameSetting.ExtraBtn_Point = GetPointStructure(right)
                             Case "tittle_btn_size"      'メニュー系ボタンのサイズ
-                                GameSetting.TittleBtn_Size = GetSizeStructure(CharCount)
+                                GameSetting.TittleBtn_Size = GetSizeStructure(right)
                             Case "entry_count"          'タイピングエントリー数
                                 ' With Option Strict Off the text converts implicitly, and a
                                 ' non-numeric value throws InvalidCastException.
-                                GameSetting.EntryCount = CharCount
+                                GameSetting.EntryCount = right
                             Case "entry_setting"        'タイピングエントリー文字列データの取得
                                 ' entry_count must come before entry_setting in the section,
                                 ' because these arrays are sized from the EntryCount held at this
                                 ' moment. An EntryCount of 0 gives empty arrays.
                                 ReDim GameSetting.EntrySetting(GameSetting.EntryCount - 1)
                                 ReDim GameSetting.EntryChar(GameSetting.EntryCount - 1)
-                                SetStrArray(GameSetting.EntrySetting, CharCount)
+                                SetStrArray(GameSetting.EntrySetting, right)
                                 'エントリー設定毎のキャラ判断
                                 For count = 0 To GameSetting.EntryCount - 1
                                     ' Remove(1) keeps only the first character, so "1..." marks
@@ -113,34 +110,34 @@ Partial Public Class MainForm
                                 ReDim GameSetting.InfoMsg(GameSetting.EntryCount - 1)
                                 ReDim GameSetting.InfoVoice(GameSetting.EntryCount - 1)
                             Case "play_mode"            'プレイ回数モード設定
-                                GameSetting.PlayMode = CharCount
+                                GameSetting.PlayMode = right
                             Case "extra_mode"           'エクストラ設定
-                                GameSetting.ExtraMode = CharCount
+                                GameSetting.ExtraMode = right
                             Case "selectform_enabled"        'キャラクター選択画面使用フラグ
-                                GameSetting.SelectForm_Enabled = CharCount
+                                GameSetting.SelectForm_Enabled = right
                             Case "voice_opt"            '音声機能使用フラグ
-                                GameSetting.VoiceOpt = CharCount
+                                GameSetting.VoiceOpt = right
                             Case "staffroll_mode"
-                                GameSetting.StaffrollMode = CharCount
+                                GameSetting.StaffrollMode = right
                             Case "staffroll_msg"
-                                Dim val As Integer = MsgPreservation(CharCount, StrArray)
+                                Dim val As Integer = MsgPreservation(right, StrArray)
                                 ReDim GameSetting.StaffrollMsg(val)
                                 ' Clone copies the array, so StaffrollMsg does not share StrArray,
                                 ' and its final length follows StrArray.
                                 GameSetting.StaffrollMsg = StrArray.Clone
                             Case "trial_mode"
-                                GameSetting.TrialMode = CharCount
+                                GameSetting.TrialMode = right
                             Case "tittle_bgm"
-                                GameSetting.TittleBGM = CharCount
+                                GameSetting.TittleBGM = right
                             Case "tittle_se"
-                                GameSetting.TittleSE = CharCount
+                                GameSetting.TittleSE = right
                             Case "staffroll_bgm"
-                                GameSetting.StaffrollBGM = CharCount
+                                GameSetting.StaffrollBGM = right
                         End Select
                     Else
                         ' Lines without ";" other than the closing tag are ignored. Without a
                         ' closing tag, reading runs to the end of the file.
-                        If right = "</tittle>" Then
+                        If left = "</tittle>" Then
                             Exit While
                         End If
                     End If

@@ -423,9 +423,9 @@ Partial Public Class MainForm
         Dim Flag As Boolean = False
 
         ' Column 0 holds the single kana, so pairs are searched from column 1 onward.
-        For i1 As Integer = 1 To rt.Youon_Kana.GetLength(1) - 1
-            If TempStr = rt.Youon_Kana(FirstDimension, i1) Then
-                Return rt.Youon_Roman(FirstDimension, OptionNo, i1)
+        For i As Integer = 1 To rt.Youon_Kana.GetLength(1) - 1
+            If TempStr = rt.Youon_Kana(FirstDimension, i) Then
+                Return rt.Youon_Roman(FirstDimension, OptionNo, i)
             End If
         Next
         If Flag = False Then

@@ -33,7 +33,7 @@ Partial Public Class MainForm
     Friend WithEvents GameOverPic As System.Windows.Forms.PictureBox
     Friend WithEvents WinFacePic As System.Windows.Forms.PictureBox
     Friend WithEvents DrawNextQuestionTimer As System.Windows.Forms.Timer
-    Friend WithEvents SeepTimer2 As System.Windows.Forms.Timer
+    Friend WithEvents GameFormShownTimer As System.Windows.Forms.Timer
 
     ''' <summary>
     ''' These control arrays are declared without a size and stay Nothing until code assigns them,
