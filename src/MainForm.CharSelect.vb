@@ -513,7 +513,7 @@ Partial Public Class MainForm
         'Zオーダーの設定
         Dim No As Integer
         ' The signal is one-based: ChoiceCharNo 0 gives "#1_".
-        Sign = "#" & CType((ChoiceCharNo + 1), String) & "_"
+        Sign = "#" & (ChoiceCharNo + 1) & "_"
         ' Three stand-picture slots, 0 left, 1 centre and 2 right, reset to their default order
         ' and cleared.
         For No = 0 To 2
@@ -525,11 +525,9 @@ Partial Public Class MainForm
 
 
         'オープニングイベント処理
-        Dim TempFlag As Boolean
-        TempFlag = EventProcessing(Sign, "オープニング")
         ' When EventProcessing returns True, any message still being drawn is stopped so it does
         ' not keep drawing over the game start.
-        If TempFlag = True Then
+        If EventProcessing(Sign, "オープニング") = True Then
             If md_MsgWnd.MW_Drawing = True Then
                 md_MsgWnd.DrawMsgTimer.Enabled = False
                 md_MsgWnd.MW_Drawing = False
@@ -614,7 +612,7 @@ Partial Public Class MainForm
             C_NamePic.Visible = True
 
         ElseIf GameSetting.P_LifeOpt = 0 Then
-            Call Me.DrawStrPic(LifeCountPic, "×" & CType(GameSetting.P_LifeMax, String))
+            Call Me.DrawStrPic(LifeCountPic, "×" & GameSetting.P_LifeMax)
             P_LifePic(0).Visible = True
             LifeCountPic.Visible = True
 
@@ -646,9 +644,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub DrawStrPic(ByVal p As PictureBox, ByVal s As String)
-        Dim TempPic As PictureBox
-        TempPic = TempStrPic
-        With TempPic
+        With TempStrPic
             .Refresh()
             .Image = New Bitmap(.Width, .Height)
             Dim TempG As Graphics = Graphics.FromImage(.Image)
@@ -667,15 +663,15 @@ Partial Public Class MainForm
 
 
             ' The gray copy at +1,+1 is drawn first so the white text lands on top as a shadow.
-            TextRenderer.DrawText(TempG, ModificationStr(TempG, Life_Font, s, TempPic.Width), Life_Font, New Point(leftplace + 1, 1), Color.Gray, TextFormatFlags.NoPrefix)
-            TextRenderer.DrawText(TempG, ModificationStr(TempG, Life_Font, s, TempPic.Width), Life_Font, New Point(leftplace, 0), Color.White, TextFormatFlags.NoPrefix)
+            TextRenderer.DrawText(TempG, ModificationStr(TempG, Life_Font, s, .Width), Life_Font, New Point(leftplace + 1, 1), Color.Gray, TextFormatFlags.NoPrefix)
+            TextRenderer.DrawText(TempG, ModificationStr(TempG, Life_Font, s, .Width), Life_Font, New Point(leftplace, 0), Color.White, TextFormatFlags.NoPrefix)
 
             '反映
             TempG.Dispose()
 
             ' Each call creates a fresh bitmap in TempStrPic, so the image handed to p is not
             ' redrawn by the next call.
-            p.Image = TempPic.Image
+            p.Image = .Image
         End With
     End Sub
 
@@ -806,10 +802,9 @@ Partial Public Class MainForm
         ' Reset once per round, before the first question.
         QuestionErrCount = 0
 
-        Dim ErrFlag As Boolean = InputWndSetting()
         ' InputWndSetting returns True on failure; the question is counted in QuestionErrCount and
         ' skipped.
-        If ErrFlag = False Then
+        If InputWndSetting() = False Then
             DrawInputStr("", RomanStr, "")
 
             ' The limit scales with the romanized length: 12 characters at a CharInputLimitTime of

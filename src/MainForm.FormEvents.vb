@@ -585,7 +585,7 @@ Partial Public Class MainForm
 
                                         If ChoiceSelectNo + 1 <= SelectStr.GetLength(0) - 1 Then
 
-                                            ChoiceSelectNo = CShort(ChoiceSelectNo + 1)
+                                            ChoiceSelectNo = ChoiceSelectNo + 1
                                             DrawSelectStrRect()
 
 
@@ -602,7 +602,7 @@ Partial Public Class MainForm
 
                                             Do Until SearchLoopCount >= SelectStr.GetLength(0) - 1
 
-                                                SearchLoopCount = CShort(SearchLoopCount + 1)
+                                                SearchLoopCount = SearchLoopCount + 1
 
                                                 If CBool(SelectStr(SearchLoopCount, 2)) = True Then
 
@@ -625,7 +625,7 @@ Partial Public Class MainForm
 
                                         If ChoiceSelectNo - 1 >= 0 Then
 
-                                            ChoiceSelectNo = CShort(ChoiceSelectNo - 1)
+                                            ChoiceSelectNo = ChoiceSelectNo - 1
                                             DrawSelectStrRect()
 
                                         End If
@@ -638,7 +638,7 @@ Partial Public Class MainForm
 
                                             Do Until SearchLoopCount <= 0
 
-                                                SearchLoopCount = CShort(SearchLoopCount - 1)
+                                                SearchLoopCount = SearchLoopCount - 1
 
                                                 If CBool(SelectStr(SearchLoopCount, 2)) = True Then
 
@@ -703,9 +703,7 @@ Partial Public Class MainForm
 
                                         ' ScriptProcessing returns True when the event script has
                                         ' ended, and only then is the next step chosen.
-                                        Dim ScEnd As Boolean = ScriptProcessing()
-
-                                        If ScEnd = True Then
+                                        If ScriptProcessing() = True Then
 
                                             If md_MsgWnd.MW_Drawing = True Then
 

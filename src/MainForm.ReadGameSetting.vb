@@ -42,7 +42,7 @@ Partial Public Class MainForm
                             If GameSetting.P_LifeMode = 1 Then
                                 LoadPicture(P_LifePic(0), Value)
                                 If GameSetting.P_LifeOpt = 1 Then
-                                    For i As Integer = 1 To GameSetting.P_LifeMax - 1 Step 1
+                                    For i As Integer = 1 To GameSetting.P_LifeMax - 1
                                         ' Every life box gets the same Image object, not a copy.
                                         ' P_LifePic needs at least P_LifeMax elements.
                                         P_LifePic(i).Image = P_LifePic(0).Image
@@ -99,7 +99,7 @@ Partial Public Class MainForm
                         Case "def_question"
                             '指定された入力問題リストが抽出されていないならゲームできない
                             GameSetting.DefQuestion = Value
-                            For i = 0 To QuestionList.Items.Count - 1 Step 1
+                            For i = 0 To QuestionList.Items.Count - 1
                                 ' QuestionList must already be filled by the parameterless
                                 ' ReadQuestionData. i + 1 is the index of the first entry after
                                 ' the matching header. If no header matches, nothing is loaded.
@@ -179,7 +179,7 @@ Partial Public Class MainForm
         Value = Value.Substring(1)
         Value = Value.Remove(Value.Length - 1)
 
-        For index = 0 To Count - 1 Step 1
+        For index = 0 To Count - 1
             pos = Value.IndexOf(">,<")
 
             If pos > -1 Then
@@ -231,7 +231,7 @@ Partial Public Class MainForm
         Dim pos As Integer
 
         Value = Value.Substring(1)
-        For index = 0 To StrArray.Length - 1 Step 1
+        For index = 0 To StrArray.Length - 1
             pos = Value.IndexOf(">,<")
 
             If pos > -1 Then
@@ -446,7 +446,7 @@ Partial Public Class MainForm
             Value = Value.Substring(1)
             Value = Value.Remove(Value.Length - 1)
 
-            For j As Integer = 0 To ThumbnailCount - 1 Step 1
+            For j As Integer = 0 To ThumbnailCount - 1
                 pos = Value.IndexOf(">,<")
 
                 If pos > -1 Then
@@ -511,7 +511,7 @@ Partial Public Class MainForm
                             ' The picture is loaded once into the first box and then copied with
                             ' ImageCopy to the rest, so every background box shows the same
                             ' picture.
-                            For i As Integer = 1 To ExtraBgPic.Length - 1 Step 1
+                            For i As Integer = 1 To ExtraBgPic.Length - 1
                                 ImageCopy(ExtraBgPic(0), ExtraBgPic(i))
                             Next
                         Case "blind_img"
@@ -528,7 +528,7 @@ Partial Public Class MainForm
         If GameSetting.ExtraMode > 0 Then
             ' ThumbnailImg is indexed by ThumbnailPic, so ReadExtraFormSetting must run first and
             ' give at least ThumbnailPic.Length entries.
-            For index = 0 To ThumbnailPic.Length - 1 Step 1
+            For index = 0 To ThumbnailPic.Length - 1
                 LoadPicture(ThumbnailPic(index), GameSetting.ThumbnailImg(index))
             Next
         End If

@@ -420,7 +420,6 @@ Partial Public Class MainForm
     Private Function LinearSearch(ByVal TempStr As String, ByVal FirstDimension As Integer) As String
 
         Dim OptionNo As Integer = GetCandidateNo(TempStr)
-        Dim Flag As Boolean = False
 
         ' Column 0 holds the single kana, so pairs are searched from column 1 onward.
         For i As Integer = 1 To rt.Youon_Kana.GetLength(1) - 1
@@ -428,12 +427,10 @@ Partial Public Class MainForm
                 Return rt.Youon_Roman(FirstDimension, OptionNo, i)
             End If
         Next
-        If Flag = False Then
-            ' The option column comes from the whole pair, so a pair not listed in GetCandidateNo
-            ' (for example "しぁ") spells its first kana with column 0, not with RomanOpt_Si; the
-            ' small kana then uses its own option.
-            Return rt.Youon_Roman(FirstDimension, OptionNo, 0) & BinarySearch(rt.Small_Kana, rt.Small_Roman, TempStr.Substring(1, 1))
-        End If
+        ' The option column comes from the whole pair, so a pair not listed in GetCandidateNo
+        ' (for example "しぁ") spells its first kana with column 0, not with RomanOpt_Si; the
+        ' small kana then uses its own option.
+        Return rt.Youon_Roman(FirstDimension, OptionNo, 0) & BinarySearch(rt.Small_Kana, rt.Small_Roman, TempStr.Substring(1, 1))
     End Function
 
 #End Region

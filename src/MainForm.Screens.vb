@@ -56,7 +56,7 @@ Partial Public Class MainForm
             ' A fresh bitmap is made on each call. The frame, highlight and texts are composed off
             ' screen and then handed to MsgWndPic in one assignment, so a partly drawn window is
             ' never shown.
-            .Image = New Bitmap(CType(.Size.Width, Integer), CType(.Size.Height, Integer))
+            .Image = New Bitmap(.Size.Width, .Size.Height)
             gr = Graphics.FromImage(.Image)
             gr.DrawImage(MW_FramePic.Image, 0, 0, .Width, .Height)
 
@@ -94,8 +94,6 @@ Partial Public Class MainForm
     Private Sub SelectEffectTimer_Tick( _
             ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles SelectEffectTimer.Tick
-        Dim EventResult As Boolean
-
         If BlinkCount >= 0 Then
             ' The click handler sets BlinkCount to 3, so the ticks at 3, 2, 1 and 0 draw the
             ' highlight off, on, off, on. The next tick, at -1, stops the timer and makes the jump
@@ -115,8 +113,6 @@ Partial Public Class MainForm
             SelectEffectTimer.Enabled = False
             SelectFlag = False
 
-            EventResult = False
-
             For i As Integer = 0 To ExeEventScript.Items.Count - 1
                 ' Looks for the exact script line "<label name>", taking the name from column 1 of
                 ' the chosen choice. Execution resumes on the line after it.
@@ -129,10 +125,9 @@ Partial Public Class MainForm
 
                     LinePointer = i + 1
 
-                    EventResult = ScriptProcessing()
                     ' False means the event has not reached its end, so the end handling is left
                     ' to later clicks on the message window.
-                    If EventResult = False Then Exit Sub
+                    If ScriptProcessing() = False Then Exit Sub
 
                     ' Stops the typing timer if text is still being drawn, so it does not keep
                     ' drawing after the event ends.
@@ -221,7 +216,6 @@ Partial Public Class MainForm
     Private Sub MsgWndPic_MouseUp( _
             ByVal sender As System.Object, _
             ByVal e As System.Windows.Forms.MouseEventArgs) Handles MsgWndPic.MouseUp
-        Dim EventResult As Boolean
         Dim DialogRes As DialogResult
 
         Select Case e.Button
@@ -257,8 +251,7 @@ Partial Public Class MainForm
                         ms.Voice_Stop()
 
                         If EventShowFlag = True Then
-                            EventResult = ScriptProcessing()
-                            If EventResult = True Then
+                            If ScriptProcessing() = True Then
                                 If md_MsgWnd.MW_Drawing = True Then md_MsgWnd.DrawMsgTimer.Enabled = False : md_MsgWnd.MW_Drawing = False
 
                                 If ExtraPlayFlag = False Then
@@ -352,7 +345,7 @@ Partial Public Class MainForm
         '描画先Picのイメージを作成
         With TempStaffrollPic
             .Refresh()
-            .Image = New Bitmap(CType(.Width, Int32), CType(.Height, Int32))
+            .Image = New Bitmap(.Width, .Height)
             gr = Graphics.FromImage(.Image)
 
             ' Scales by screen height: 480 gives 1.0, 600 gives 1.25, and any other height gives
@@ -583,7 +576,7 @@ Partial Public Class MainForm
             Else
                 With ThumbnailBtnPic(j)
                     .Refresh()
-                    .Image = New Bitmap(CType(.Width, Int32), CType(.Height, Int32))
+                    .Image = New Bitmap(.Width, .Height)
                     gr = Graphics.FromImage(.Image)
                     gr.DrawImage(PictureDraw.MonotoneEffect(Ro_ThumbnailBtnPic(j).Image, 0), 0, 0, .Width, .Height)
                     gr.Dispose()
@@ -665,8 +658,6 @@ Partial Public Class MainForm
 
     'エクストラでのイベント開始設定
     Private Sub ExtraEventStartSetting()
-        Dim EventResult As Boolean              'イベント最後まで実行された場合真
-
         EventShowFlag = True
         SelectFlag = False
         MsgWndDrawFlag = True
@@ -710,8 +701,7 @@ Partial Public Class MainForm
 
         ' True means the event ran to its end at once. Otherwise message window clicks drive it
         ' and call ExtraEventEndSetting at its end.
-        EventResult = ExtraEventProcessing()
-        If EventResult = True Then
+        If ExtraEventProcessing() = True Then
             If md_MsgWnd.MW_Drawing = True Then md_MsgWnd.DrawMsgTimer.Enabled = False : md_MsgWnd.MW_Drawing = False
             ExtraEventEndSetting()
         End If

@@ -7,7 +7,6 @@ Partial Public Class MainForm
     Public Sub DrawInputStr(ByVal AfterStr As String, ByVal BeforeStr As String, Optional ByVal TypeMissStr As String = "")
         '入力済みの文字＋未入力の文字を描く。
         '入力した文字があってるかどうか判別する場合は引数「TypeMissStr」にも文字を入れる。
-        Dim TempBitmap As Bitmap
         Dim TempGra As Graphics
         Dim TypeMissStr_Size As Size, BeforeStr_Size As Size
 
@@ -211,7 +210,7 @@ Partial Public Class MainForm
                         ' C_LifeMax 100 and C_LifeValue 70 gives a width of 140 before DrawRatio
                         ' scaling.
                         C_LifeValue -= RomanStr.Length
-                        C_LifeGauge_Width = CInt(GameSetting.LifeGauge_Size.Width * (CDbl(C_LifeValue) / CDbl(GameSetting.C_LifeMax)))
+                        C_LifeGauge_Width = CInt(GameSetting.LifeGauge_Size.Width * (C_LifeValue / GameSetting.C_LifeMax))
                         C_LifeGaugePic.Width = CInt(C_LifeGauge_Width * GameSetting.DrawRatio)
 
                         ' Closing input and stopping the timer before the effects start means
@@ -260,7 +259,7 @@ Partial Public Class MainForm
                     ' at the next InputRemainingTimer tick.
                     InputRemainingTime -= GameSetting.TypeMissSubTime
                     ' For example, a bar 300 wide with 90 of 120 ticks left gives a width of 225.
-                    LimitBar_Width = CInt(LimitBarPic_Size.Width * (CDbl(InputRemainingTime) / CDbl(InputLimitTime)))
+                    LimitBar_Width = CInt(LimitBarPic_Size.Width * (InputRemainingTime / InputLimitTime))
                     LimitBarPic.Width = CInt(LimitBar_Width * GameSetting.DrawRatio)
                 End If
             End If
@@ -270,7 +269,7 @@ Partial Public Class MainForm
     Private Sub InputRemainingTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InputRemainingTimer.Tick
         '制限時間をへらしてLB更新
         InputRemainingTime -= 1
-        LimitBar_Width = CInt(LimitBarPic_Size.Width * (CDbl(InputRemainingTime) / CDbl(InputLimitTime)))
+        LimitBar_Width = CInt(LimitBarPic_Size.Width * (InputRemainingTime / InputLimitTime))
         LimitBarPic.Width = CInt(LimitBar_Width * GameSetting.DrawRatio)
         '制限時間が0以下になったら
         If InputRemainingTime <= 0 Then
@@ -282,9 +281,9 @@ Partial Public Class MainForm
             '自分のライフ更新
             If GameSetting.P_LifeMode = 0 Then
                 P_LifeValue -= RomanStr.Length
-                P_LifeGauge_Width = CInt(GameSetting.LifeGauge_Size.Width * (CDbl(P_LifeValue) / CDbl(GameSetting.P_LifeMax)))
+                P_LifeGauge_Width = CInt(GameSetting.LifeGauge_Size.Width * (P_LifeValue / GameSetting.P_LifeMax))
                 P_LifeGaugePic.Width = CInt(P_LifeGauge_Width * GameSetting.DrawRatio)
-                P_LifeGauge_Left = CInt(GameSetting.LifeGauge_Size.Width - P_LifeGauge_Width)
+                P_LifeGauge_Left = GameSetting.LifeGauge_Size.Width - P_LifeGauge_Width
                 P_LifeGaugePic.Left = CInt(P_LifeGauge_Left * GameSetting.DrawRatio)
             Else
                 P_LifeValue -= 1
