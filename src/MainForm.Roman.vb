@@ -571,11 +571,11 @@ Partial Public Class MainForm
 
         ' For any other PlayMode, only the sound is stopped.
         Select Case GameSetting.PlayMode
-            Case 0          'Normal
+            Case Modes.Normal
                 sd.GameClearFlag(ChoiceCharNo) = True
                 WriteSaveData()
                 DrawStaffroll()
-            Case 1      'Continuation
+            Case Modes.Noveler      'Continuation
                 Dim NextCharNo As Integer
                 Dim CharFlag As Boolean = False
 

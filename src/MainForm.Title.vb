@@ -459,7 +459,7 @@ Partial Public Class MainForm
         If GameSetting.ExtraMode = 1 Then
             ' In play mode 0, one cleared entry is enough. In other modes, every entry whose mode
             ' digit is 1 must be cleared. If no entry has mode 1, extras stay enabled.
-            If GameSetting.PlayMode = 0 Then
+            If GameSetting.PlayMode = Modes.Normal Then
                 For i = 0 To GameSetting.EntryCount - 1
                     If sd.GameClearFlag(i) Then
                         ExtraMode_Enabled = True
@@ -595,7 +595,7 @@ Partial Public Class MainForm
         ms.BGM_Stop()
         Select Case GameSetting.PlayMode
             'ゲームモード
-            Case 0
+            Case Modes.Normal
                 If GameSetting.SelectForm_Enabled Then
                     TittlePic.Visible = False
                     SelectFormShown()
@@ -612,7 +612,7 @@ Partial Public Class MainForm
                     GameFormShown()
                 End If
                 'シナリオモード
-            Case 1
+            Case Modes.Noveler
                 For i = 0 To GameSetting.EntryCount - 1
                     If GameSetting.EntryChar(i) Then
                         ChoiceCharNo = i
