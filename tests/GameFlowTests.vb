@@ -28,7 +28,7 @@ Public Class GameFlowTests
         Return f
     End Function
 
-    ' J1：サンプルゲームが PR 画像のあとタイトルまで起動する
+    ' サンプルゲームが PR 画像のあとタイトルまで起動する
     <Fact>
     Public Sub SampleStartsToTitle()
         Dim f As MainForm = ToTitle()
@@ -47,7 +47,7 @@ Public Class GameFlowTests
         GameHost.EndGame()
     End Sub
 
-    ' J9：エンディングでクリアが保存され、スタッフロールを経てタイトルへ（鍵付きキャラとアルバムが開く）
+    ' エンディングでクリアが保存され、スタッフロールを経てタイトルへ（鍵付きキャラとアルバムが開く）
     <Fact>
     Public Sub EndingSavesClearAndRollsToTitle()
         Dim f As MainForm = ToQuestion()
@@ -63,7 +63,7 @@ Public Class GameFlowTests
         GameHost.EndGame()
     End Sub
 
-    ' J9：続けて遊ぶモード（play_mode 1）では、エンディングのあと次に登場するキャラクターのゲームが始まる
+    ' 続けて遊ぶモード（play_mode 1）では、エンディングのあと次に登場するキャラクターのゲームが始まる
     <Fact>
     Public Sub ContinuationModeStartsNextCharacter()
         Dim f As MainForm = ToTitle()
@@ -81,7 +81,7 @@ Public Class GameFlowTests
         GameHost.EndGame()
     End Sub
 
-    ' J9：時間切れで体力が尽きるとゲームオーバー画面、Enter でタイトルへ
+    ' 時間切れで体力が尽きるとゲームオーバー画面、Enter でタイトルへ
     <Fact>
     Public Sub GameOverReturnsToTitle()
         Dim f As MainForm = ToQuestion()
@@ -95,7 +95,7 @@ Public Class GameFlowTests
         GameHost.EndGame()
     End Sub
 
-    ' J10：次の起動で保存された進行を読み、別タイトルのセーブは初期化される
+    ' 次の起動で保存された進行を読み、別タイトルのセーブは初期化される
     <Fact>
     Public Sub SavedProgressIsReadAndOtherTitleStartsFresh()
         Dim f As MainForm = ToTitle()
@@ -117,7 +117,7 @@ Public Class GameFlowTests
         GameHost.EndGame()
     End Sub
 
-    ' J12：選択・ゲーム・アルバムは確認して戻り、ゲームオーバーはすぐ戻る
+    ' 選択・ゲーム・アルバムは確認して戻り、ゲームオーバーはすぐ戻る
     <Fact>
     Public Sub EscapeGoesBackOnEachScreen()
         Dim f As MainForm = ToTitle()

@@ -7,7 +7,7 @@ Public Class MsgDrawTests
         End Using
     End Function
 
-    ' J6：キャラを決めると解説文が徐々に描かれ、Enter で全部出て、ゲームが始まる
+    ' キャラを決めると解説文が徐々に描かれ、Enter で全部出て、ゲームが始まる
     <Fact>
     Public Sub DecidingCharacterDrawsInfoThenGameStarts()
         Dim f As MainForm = ToTitle()

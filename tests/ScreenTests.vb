@@ -12,7 +12,7 @@ Public Class ScreenTests
         Return CType(i, Bitmap).GetPixel(CInt(x * (i.Width - 1)), CInt(y * (i.Height - 1))).ToArgb()
     End Function
 
-    ' J3：PR 画像がコマ送りで黒まで暗くなって消え、タイトルが出る
+    ' PR 画像がコマ送りで黒まで暗くなって消え、タイトルが出る
     <Fact>
     Public Sub SplashFadesIntoTitle()
         Dim f As MainForm = GameHost.StartGame()
@@ -28,7 +28,7 @@ Public Class ScreenTests
         GameHost.EndGame()
     End Sub
 
-    ' J4：キーで選択が動き（エクストラは解放時だけ）、「終了」で暗号化して保存し、次の起動が読む
+    ' キーで選択が動き（エクストラは解放時だけ）、「終了」で暗号化して保存し、次の起動が読む
     <Fact>
     Public Sub TitleKeysExtraAndExitSave()
         Dim f As MainForm = ToTitle()
@@ -55,7 +55,7 @@ Public Class ScreenTests
         GameHost.EndGame()
     End Sub
 
-    ' J11：アルバムのページ送り、未読は目隠し画像、既読を選ぶとそのイベントを再生
+    ' アルバムのページ送り、未読は目隠し画像、既読を選ぶとそのイベントを再生
     <Fact>
     Public Sub AlbumPagesBlindAndReplay()
         Dim f As MainForm = ToTitle()

@@ -24,7 +24,7 @@ Public Class SoundTests
         File.Delete(LogPath)
     End Function
 
-    ' J13：体験版の「Powered by」リンクを押すと、その URL が URL を開くもの（xdg-open）に渡る
+    ' 体験版の「Powered by」リンクを押すと、その URL が URL を開くもの（xdg-open）に渡る
     <Fact>
     Public Sub TrialLinkHandsAddressToOpener()
         Dim f As MainForm = ToTitle()
@@ -39,7 +39,7 @@ Public Class SoundTests
         End Try
     End Sub
 
-    ' J5：タイトルの右クリックで開くオプションで BGM の音量を変えると、鳴っている BGM に届き、終了時に保存され次の起動で読まれる
+    ' タイトルの右クリックで開くオプションで BGM の音量を変えると、鳴っている BGM に届き、終了時に保存され次の起動で読まれる
     <Fact>
     Public Sub VolumeFromOptionsReachesMusicAndIsSaved()
         Dim f As MainForm = ToTitle()

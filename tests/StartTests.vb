@@ -2,7 +2,7 @@
 
 Public Class StartTests
 
-    ' J1：Data がなければ警告を出して閉じる
+    ' Data がなければ警告を出して閉じる
     <Fact>
     Public Sub WithoutDataWarnsAndCloses()
         Dim Moved As String = GameHost.DataFolder() & ".off"
@@ -18,7 +18,7 @@ Public Class StartTests
         End Try
     End Sub
 
-    ' J2：起動中にもう一度起動すると、起動中の方が「既に起動しています」を出し、二つ目は終わる
+    ' 起動中にもう一度起動すると、起動中の方が「既に起動しています」を出し、二つ目は終わる
     <Fact>
     Public Sub SecondStartHandsOverToRunningOne()
         Dim Before As Integer = WindowNames().Length

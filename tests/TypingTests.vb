@@ -44,7 +44,7 @@ Public Class TypingTests
         Return DirectCast(Field(f, "AdminLabelFlag"), Boolean()())(e)(l)
     End Function
 
-    ' J7：ミスは時間を減らし、打ち終えれば相手に、時間切れなら自分に文字数分のダメージ
+    ' ミスは時間を減らし、打ち終えれば相手に、時間切れなら自分に文字数分のダメージ
     <Fact>
     Public Sub TypingHitsMissesAndTimesOut()
         Dim f As MainForm = ToQuestion(ToOpening())
@@ -68,7 +68,7 @@ Public Class TypingTests
         GameHost.EndGame()
     End Sub
 
-    ' J8：選択肢は互いに重ならず、キーで選ぶとそのラベルへ進み、勝利2では見たラベル（いいえ）の条件でルートBが選ばれる
+    ' 選択肢は互いに重ならず、キーで選ぶとそのラベルへ進み、勝利2では見たラベル（いいえ）の条件でルートBが選ばれる
     <Fact>
     Public Sub ChoiceByKeysAndRouteBySeenLabel()
         Dim f As MainForm = ToOpening()
