@@ -554,19 +554,19 @@ Partial Public Class MainForm
                 TempRouteSetting = TempRouteSetting.Substring(eventstart + 2)
 
                 '最初の選択肢を追加
-                Dim name As Integer = WorkStr.IndexOf("//<")
+                Dim pos As Integer = WorkStr.IndexOf("//<")
                 ' A segment without "//<" makes Remove(-1) throw.
-                ResultStr &= WorkStr.Remove(name) & "//<"
-                WorkStr = WorkStr.Substring(name + 3)
+                ResultStr &= WorkStr.Remove(pos) & "//<"
+                WorkStr = WorkStr.Substring(pos + 3)
 
                 '２個目以降の選択肢を追加
                 Dim TempFlag2 As Boolean = False
                 Dim No As Integer = 0
                 While TempFlag2 = False
-                    name = WorkStr.IndexOf(">,<")
-                    If name > -1 Then
-                        ResultStr &= WorkStr.Remove(name) & ">,<"
-                        WorkStr = WorkStr.Substring(name + 3)
+                    pos = WorkStr.IndexOf(">,<")
+                    If pos > -1 Then
+                        ResultStr &= WorkStr.Remove(pos) & ">,<"
+                        WorkStr = WorkStr.Substring(pos + 3)
 
                         No += 1
                         If No >= 5 Then

@@ -285,32 +285,32 @@ Partial Public Class MainForm
                         ReDim sd.SaveLabelName(i)(AdminLabelName(i).Length - 1)
                         ReDim sd.SaveLabelFlag(i)(AdminLabelFlag(i).Length - 1)
                     Next
-                    Dim liv As Boolean
+                    Dim find As Boolean
                     ' Events and labels are matched by name. Saved flags carry over for names
                     ' still in the script, new names get False, and names no longer in the script
                     ' are dropped.
                     For i = 0 To AdminEventName.Length - 1
-                        liv = False
+                        find = False
                         For j = 0 To TempEventName.Length - 1
                             If AdminEventName(i) = TempEventName(j) Then
-                                liv = True
+                                find = True
                                 Exit For
                             End If
                         Next
-                        If liv = True Then
+                        If find = True Then
                             ' After Exit For, j holds the index of the matching saved event.
                             sd.SaveEventName(i) = TempEventName(j)
                             For k = 0 To AdminLabelName(i).Length - 1
-                                liv = False
+                                find = False
                                 ' EventCount is reused here as a loop index. After Exit For it
                                 ' holds the matching saved label's index.
                                 For EventCount = 0 To TempLabelName(j).Length - 1
                                     If AdminLabelName(i)(k) = TempLabelName(j)(EventCount) Then
-                                        liv = True
+                                        find = True
                                         Exit For
                                     End If
                                 Next
-                                If liv = True Then
+                                If find = True Then
                                     sd.SaveLabelName(i)(k) = TempLabelName(j)(EventCount)
                                     sd.SaveLabelFlag(i)(k) = TempLabelFlag(j)(EventCount)
                                 Else
@@ -380,15 +380,15 @@ Partial Public Class MainForm
     Private Function GetSizeStructure(ByVal SizeStr As String) As System.Drawing.Size
 
         Dim F, H, W As Integer
-        Dim liv As Boolean = False
-        While liv = False
+        Dim EndFlag As Boolean = False
+        While EndFlag = False
             F = SizeStr.IndexOf(",")
             If F > -1 Then
                 W = CInt(SizeStr.Remove(F))
                 SizeStr = SizeStr.Substring(F + 1)
             Else
                 H = CInt(SizeStr)
-                liv = True
+                EndFlag = True
             End If
         End While
         GetSizeStructure = New Size(W, H)

@@ -456,16 +456,16 @@ Partial Public Class MainForm
         'MsgPreservation = ページ数(一行目ならば0)
         'TempArray(MsgPreservation)に1ページ目が格納される
 
-        Dim FolderFlag As Boolean   '分割終了判定フラグ
+        Dim EndFlag As Boolean      '分割終了判定フラグ
         Dim i As Integer            'ページカウンタ
         Dim v As Integer            'インデックス(一時保存用)
 
-        FolderFlag = False
+        EndFlag = False
         i = 0
 
         ReDim TempArray(i)
 
-        Do Until FolderFlag = True
+        Do Until EndFlag = True
             ' Example: "A<p>B<p>C" fills TempArray with "A", "B", "C" and returns 2. A line
             ' without <p> gives one page and 0, and a trailing <p> adds an empty last page.
             v = MsgLine.IndexOf("<p>")
@@ -476,7 +476,7 @@ Partial Public Class MainForm
                 ReDim Preserve TempArray(i)
             Else
                 TempArray(i) = MsgLine
-                FolderFlag = True
+                EndFlag = True
             End If
         Loop
 
